@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.IO.Ports
 Imports System.Net.Sockets
-Imports System.Text.ASCIIEncoding
 Imports System.Text
 Imports System.Threading
 Imports System.Xml
