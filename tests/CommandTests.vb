@@ -47,7 +47,7 @@ Public Class CommandTests
     End Sub
 
     <Fact>
-    Public Sub Settings_CommandsAndComPortPersistAcrossRestart()
+    Public Sub Settings_CommandsPersistAcrossRestart()
         Using run As New FormRun
             run.AddCommand(0, True, "TCP", 5000, "0x5B TEST 0x5D")
             run.AddCommand(0, False, "UDP", 5001, "OPEN")
