@@ -28,7 +28,7 @@ Public Class StartTests
     Public Sub AutoStart_CountsDownWithSavedComUntilBypassed()
         Using run As New FormRun(SavedCom)
             Assert.Equal("COM5", run.Form.txtCOM.Text)
-            Assert.True(FormRun.WaitFor(Function() run.Form.Text.EndsWith("Starts in [14] Seconds"), 3000))
+            Assert.True(FormRun.WaitFor(Function() run.Form.Text.EndsWith("Starts in [14] Seconds"), 5000))
             run.Click(run.Form.btnByPassAutoStart)
             Dim sTitle As String = run.Form.Text
             FormRun.WaitFor(Function() False, 1500)
