@@ -17,8 +17,8 @@ Public Class frmMain
     Dim iPollingInterval_Slow As Integer = 2500
     ''' <summary>
     ''' The close box only minimizes to the tray. A real close comes from the tray Exit item or from
-    ''' a close reason other than the user, such as Windows shutdown. Only then is the port closed
-    ''' and the settings saved.
+    ''' a close reason other than the user, such as Windows shutdown. Only then is the port closed,
+    ''' the settings saved and the tray icon hidden.
     ''' </summary>
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing And bExitRequested = False Then
@@ -40,6 +40,7 @@ Public Class frmMain
                 End If
             End If
             SaveGlobProgramSettings()
+            GPIO_Icon.Visible = False
         End If
     End Sub
 

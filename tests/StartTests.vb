@@ -46,6 +46,7 @@ Public Class StartTests
             run.Form.txtCOM.Text = "com9"
             run.ExitProgram()
             Assert.True(run.Form.IsDisposed)
+            Assert.False(run.Form.GPIO_Icon.Visible)
             Assert.Contains("<COMPort_Name>COM9</COMPort_Name>", File.ReadAllText(run.SettingsFile))
 
             run.Start()
