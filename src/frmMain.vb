@@ -880,9 +880,8 @@ ErrHandler:
     Private Sub tbMain_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tbMain.SelectedIndexChanged
         If tbMain.SelectedIndex = 1 Then
             Me.Height = 664
-            Dim SelectedIndex As Integer = 0
+            Dim SelectedIndex As Integer = Me.tbGPIO_Inputs.SelectedIndex
             LoadCommandListBox_Open(SelectedIndex)
-            SelectedIndex = 0
             LoadCommandListBox_Closure(SelectedIndex)
         Else
             Me.Height = 275

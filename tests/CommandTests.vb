@@ -37,6 +37,11 @@ Public Class CommandTests
             Assert.Equal({"desc B", "B", "UDP", "127.0.0.1", "5001"}, Row(run.Form.dgv_Open, 0))
             run.Form.tbGPIO_Inputs.SelectedIndex = 1
             Assert.Equal(0, run.Form.dgv_Closure.Rows.Count + run.Form.dgv_Open.Rows.Count)
+            run.AddCommand(0, True, "TCP", 5000, "ZERO")
+            run.Form.tbGPIO_Inputs.SelectedIndex = 2
+            run.Form.tbMain.SelectedIndex = 0
+            run.Form.tbMain.SelectedIndex = 1
+            Assert.Equal("0x5B A", Row(run.Form.dgv_Closure, 0)(1))
 
             run.Form.tbGPIO_Inputs.SelectedIndex = 2
             run.Form.txtPort.Text = "x"
