@@ -43,7 +43,6 @@ Public Class CommandTests
             run.Form.tbMain.SelectedIndex = 1
             Assert.Equal("0x5B A", Row(run.Form.dgv_Closure, 0)(1))
 
-            run.Form.tbGPIO_Inputs.SelectedIndex = 2
             run.Form.txtPort.Text = "x"
             run.Click(run.Form.btnAdd_Command)
             Assert.Equal({"Missing a required value"}, run.Messages)
