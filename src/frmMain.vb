@@ -243,6 +243,7 @@ Public Class frmMain
                     AddMSG("Error Deserializing Settings: ")
                 End If
                 iError = True
+                If sr IsNot Nothing Then sr.Close()
             End Try
 
             If iError = True Then
@@ -392,7 +393,7 @@ Public Class frmMain
             AddMSG("TCP Connecting to " & CMD.IP & ":" & CMD.IPPort)
             ' The constructor resolves the host and connects before returning, so the worker
             ' blocks here until the connection succeeds or throws. Only SocketException and
-            ' ArgumentNullException are caught below.
+            ' ArgumentNullException are caught below; Finally closes the client on any exception.
             client = New TcpClient(CMD.IP.Trim, CMD.IPPort)
             NetStream = client.GetStream()
             If NetStream.CanWrite Then
@@ -428,6 +429,8 @@ Public Class frmMain
                 AddMSG(ex.Message)
             End If
             b = False
+        Finally
+            If client IsNot Nothing Then client.Close()
         End Try
 
         Return b
@@ -734,7 +737,12 @@ ErrHandler:
 
     Private Sub Dispatch(cmds As List(Of clsCommand))
         If cmds Is Nothing Then Return
-        For Each cmd As clsCommand In cmds
+        ' Runs on the serial thread while the UI may add or remove commands; both lock the list.
+        Dim cmdsCopy() As clsCommand
+        SyncLock cmds
+            cmdsCopy = cmds.ToArray
+        End SyncLock
+        For Each cmd As clsCommand In cmdsCopy
             If cmd Is Nothing OrElse cmd.Proto Is Nothing Then Continue For
             Select Case cmd.Proto.ToUpper.Trim
                 Case "TCP" : TCP_Send_BG(cmd)
@@ -783,7 +791,9 @@ ErrHandler:
                 If iIndexSelected >= 0 Then
                     If Not CmdList Is Nothing Then
                         If iIndexSelected < CmdList.Count Then
-                            CmdList.RemoveAt(iIndexSelected)
+                            SyncLock CmdList
+                                CmdList.RemoveAt(iIndexSelected)
+                            End SyncLock
                             LoadCommandListBox_Closure(iSelected)
                         End If
                     End If
@@ -794,7 +804,9 @@ ErrHandler:
                 If iIndexSelected >= 0 Then
                     If Not CmdList Is Nothing Then
                         If iIndexSelected < CmdList.Count Then
-                            CmdList.RemoveAt(iIndexSelected)
+                            SyncLock CmdList
+                                CmdList.RemoveAt(iIndexSelected)
+                            End SyncLock
                             LoadCommandListBox_Open(iSelected)
                         End If
                     End If
@@ -861,13 +873,17 @@ ErrHandler:
 
                 Dim CmdList As List(Of clsCommand) = glob_ProgramSettings.GetCloseCommands(SelectedIndex)
                 If Not CmdList Is Nothing Then
-                    CmdList.Add(clsCMD)
+                    SyncLock CmdList
+                        CmdList.Add(clsCMD)
+                    End SyncLock
                     LoadCommandListBox_Closure(SelectedIndex)
                 End If
             Else
                 Dim CmdList As List(Of clsCommand) = glob_ProgramSettings.GetOpenCommands(SelectedIndex)
                 If Not CmdList Is Nothing Then
-                    CmdList.Add(clsCMD)
+                    SyncLock CmdList
+                        CmdList.Add(clsCMD)
+                    End SyncLock
                     LoadCommandListBox_Open(SelectedIndex)
                 End If
 
