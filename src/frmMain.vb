@@ -44,7 +44,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim name As String = "ObraVia GPIO" & Application.ProductVersion
         Me.Text = name
         AddMSG(name)
@@ -211,7 +211,7 @@ Public Class frmMain
     End Sub
     ''' <summary>
     ''' On a missing or unreadable file, the defaults in glob_ProgramSettings stay and
-    ''' SettingsLoadedProperly is False. Form1_Load reads that flag, not the return value.
+    ''' SettingsLoadedProperly is False. frmMain_Load reads that flag, not the return value.
     ''' </summary>
     Public Function ReadGlobProgramSettings() As Boolean
         Dim Config As New clsProgramSettings
@@ -511,7 +511,7 @@ Public Class frmMain
         Me.Activate()
     End Sub
 
-    Private Sub NotifyIcon1_DoubleClick(sender As Object, e As EventArgs) Handles GPIO_Icon.DoubleClick
+    Private Sub GPIO_Icon_DoubleClick(sender As Object, e As EventArgs) Handles GPIO_Icon.DoubleClick
         RestoreFromTray()
     End Sub
 
