@@ -238,7 +238,7 @@ Public Class frmMain
                 sr.Close()
             Catch ex As Exception
                 If Not ex.Message Is Nothing Then
-                    AddMSG("Error Deserializing Settings: " & ex.Message.ToString)
+                    AddMSG("Error Deserializing Settings: " & ex.Message)
                 Else
                     AddMSG("Error Deserializing Settings: ")
                 End If
@@ -330,13 +330,11 @@ Public Class frmMain
         Try
             forWorker = DirectCast(sender, BackgroundWorker)
         Catch ex As Exception
-            Dim a As String = ex.Message
         End Try
         If forWorker IsNot Nothing Then
             Try
                 forWorker.Dispose()
             Catch ex As Exception
-                Dim a As String = ex.Message
             End Try
         End If
 
@@ -373,7 +371,6 @@ Public Class frmMain
         Try
             forWorker = DirectCast(sender, BackgroundWorker)
         Catch ex As Exception
-            Dim a As String = ex.Message
             ErrorFound = True
         End Try
         If ErrorFound = False And Not forWorker Is Nothing Then
@@ -381,7 +378,6 @@ Public Class frmMain
                 forWorker.Dispose()
                 GC.Collect()
             Catch ex As Exception
-                Dim a As String = ex.Message
             End Try
         End If
     End Sub
