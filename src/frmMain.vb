@@ -221,7 +221,7 @@ Public Class frmMain
         If Directory.Exists(ConfigPath) = False Then Directory.CreateDirectory(ConfigPath)
         ConfigPath = ConfigPath & "\GPIOSettings.pgm"
         If File.Exists(ConfigPath) = True Then
-            Dim iError As Boolean = False
+            Dim bError As Boolean = False
             Try
                 Dim Deserializer As XmlSerializer = New XmlSerializer(Config.GetType)
                 sr = New StreamReader(ConfigPath)
@@ -242,11 +242,11 @@ Public Class frmMain
                 Else
                     AddMSG("Error Deserializing Settings: ")
                 End If
-                iError = True
+                bError = True
                 If sr IsNot Nothing Then sr.Close()
             End Try
 
-            If iError = True Then
+            If bError = True Then
                 AddMSG("ReadGlobProgramSettings Error 102 - Error reading settings file")
                 Me.SettingsLoadedProperly = False
                 Return False
