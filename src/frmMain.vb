@@ -278,12 +278,12 @@ Public Class frmMain
             b = False
         End Try
         If b = True Then
-            Dim B0 As List(Of Byte) = Nothing
-            If ConvertCommandToByteList(CMD.Command, B0) Then
-                If B0 IsNot Nothing Then
-                    If B0.Count > 0 Then
-                        AddMSG("UDP Transmitting" & B0.Count.ToString & " bytes")
-                        Dim toSend() As Byte = B0.ToArray
+            Dim ByteList As List(Of Byte) = Nothing
+            If ConvertCommandToByteList(CMD.Command, ByteList) Then
+                If ByteList IsNot Nothing Then
+                    If ByteList.Count > 0 Then
+                        AddMSG("UDP Transmitting" & ByteList.Count.ToString & " bytes")
+                        Dim toSend() As Byte = ByteList.ToArray
                         u.Send(toSend, toSend.Length)
                     End If
                 End If
@@ -393,12 +393,12 @@ Public Class frmMain
             client = New TcpClient(CMD.IP.Trim, CMD.IPPort)
             NetStream = client.GetStream()
             If NetStream.CanWrite Then
-                Dim B0 As List(Of Byte) = Nothing
-                If ConvertCommandToByteList(CMD.Command, B0) Then
-                    If B0 IsNot Nothing Then
-                        If B0.Count > 0 Then
-                            AddMSG("TCP Transmitting " & B0.Count.ToString & " bytes")
-                            For Each bx As Byte In B0
+                Dim ByteList As List(Of Byte) = Nothing
+                If ConvertCommandToByteList(CMD.Command, ByteList) Then
+                    If ByteList IsNot Nothing Then
+                        If ByteList.Count > 0 Then
+                            AddMSG("TCP Transmitting " & ByteList.Count.ToString & " bytes")
+                            For Each bx As Byte In ByteList
                                 NetStream.WriteByte(bx)
                             Next
                         End If
@@ -457,10 +457,10 @@ Public Class frmMain
                 End If
             End If
             If bIsHex Then
-                Dim sVXPart As String = sPart.Substring(2)
+                Dim sHexPart As String = sPart.Substring(2)
                 Dim i As Integer = -1
                 Try
-                    i = Convert.ToInt32(sVXPart, 16)
+                    i = Convert.ToInt32(sHexPart, 16)
                 Catch ex As Exception
                     i = -1
                 End Try
