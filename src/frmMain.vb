@@ -412,7 +412,6 @@ Public Class frmMain
                 b = False
             End If
             NetStream.Close()
-            client.Close()
         Catch ex As SocketException
             AddMSG("Socket Exception ")
             If Not ex.Message Is Nothing Then
